@@ -256,7 +256,7 @@ Public Class ECD_main
         FileOpen(Nfile, "fd" & Environ("PcLocal"), OpenMode.Output)
 
         Print(Nfile, "ELENCO CAMERE DISPONIBILI DAL " & Microsoft.VisualBasic.Left(D1, 10) & " AL " & Microsoft.VisualBasic.Left(D2, 10) & vbCrLf)
-        Print(Nfile, Riga(1), vbCrLf)
+        Print(Nfile, Riga(1) & vbCrLf)
         Print(Nfile, Riga(2) & vbCrLf)
         Print(Nfile, Riga(3) & vbCrLf)
 
