@@ -4,8 +4,10 @@
 
 Module Ambiente
     ' Makes an empty data folder from Schema.sql and a working folder with DOC in it, and points
-    ' the program at them as the README's start does.
+    ' the program at them as the README's start does. The print menu starts anew too, as in a new
+    ' run of the program: under Mono its PrintDocument keeps the first of print and preview.
     Sub NuovoAmbiente()
+        Global.EleCamDisp.My.MyProject.Forms.SHMenuStampa = Nothing
         Dim Radice As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Dim Dati As String = Path.Combine(Radice, "dati")
         Directory.CreateDirectory(Dati)
