@@ -19,6 +19,7 @@ Public Class ListaTests
         Dim Finestra = NuovaFinestra()
         Dim Report = Stampa(Finestra, #3/1/2027#, #3/8/2027#)
         Assert.Equal("ELENCO CAMERE DISPONIBILI DAL 01/03/2027 AL 08/03/2027", Report(0))
+        Assert.All(Report.Skip(1), Sub(Linea) Assert.Equal(Report(2).Length, Linea.Length))
         Assert.Equal({Riga("101", "DOPPIA", 2, "01/03/2027", "08/03/2027"),
                       Riga("102", "DOPPIA", 2, "01/03/2027", "03/03/2027"),
                       Riga("102", "DOPPIA", 2, "06/03/2027", "08/03/2027"),
