@@ -125,7 +125,7 @@ Public Class ECD_main
         DBScrivania.Close()
 
     'Se è un'opzione e si sta modificando la stessa non rileva la disponibilità della camera prenotata
-        If Tipo <> "O" Or Codice <> 0 Then
+        If Tipo <> "O" Or Codice = 0 Then
 
             DBScrivania = DAODBEngine_definst.Workspaces(0).OpenDatabase(Environ("SHDATI") & "Scheda_Cliente.mdb")
             RSScrivania = DBScrivania.OpenRecordset("Select NumeroProgressivo,NumeroPrenotazione From Scheda_Cliente Where NumeroHotel = 1 and NumeroCamera = '" & Replace(Camera, "'", "''") & "' and Partito <> 'S' and DataArrivo < '" & D2 & "' and DataPartenza > '" & D1 & "'", DAO.RecordsetTypeEnum.dbOpenDynaset)

@@ -63,7 +63,12 @@ Public Class ListaTests
         Aggiungi("Scheda_Prenotazione.mdb", "Scheda_Prenotazione", 1, 7, "C")
         Aggiungi("Camere_Prenotazione.mdb", "Camere_Prenotazione", 1, 7, "102", "C", 2, "20270303", "20270306")
         Aggiungi("Camere_Prenotazione.mdb", "Camere_Prenotazione", 1, 9, "201", "C", 1, "20270303", "20270306")
+        Aggiungi("Scheda_Cliente.mdb", "Scheda_Cliente", 1, 4, 0, "101", "N", "20270301", "20270303")
+        Aggiungi("Scheda_Cliente.mdb", "Scheda_Cliente", 1, 5, 0, "102", "S", "20270301", "20270303")
         Dim Finestra As New ECD_main
+        ' A guest still in the room blocks it; one who has left does not.
+        Assert.Equal(0, Finestra.CtrlDispo3("101", "02/03/2027", "03/03/2027", "O", 0))
+        Assert.Equal(1, Finestra.CtrlDispo3("102", "02/03/2027", "03/03/2027", "O", 0))
         ' Out of service from the 5th to the 7th: the end day blocks too.
         Assert.Equal(1, Finestra.CtrlDispo3("101", "04/03/2027", "05/03/2027", "O", 0))
         Assert.Equal(0, Finestra.CtrlDispo3("101", "07/03/2027", "08/03/2027", "O", 0))
