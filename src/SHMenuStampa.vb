@@ -178,21 +178,21 @@ Public Class SHMenuStampa
                         ' A comma with a digit before it and two digits after is taken as a
                         ' decimal comma. The last space already written becomes "€" and the comma
                         ' becomes ".", so " 1.234,50" is written as "€1234.50".
-                        If Mid(Acapo, I - 1, 1) >= "0" And Mid(Acapo, I - 1, 1) <= "9" And (Mid(Acapo, I + 1, 1) >= "0" And Mid(Acapo, I + 1, 1) <= "9") And (Mid(Acapo, I + 2, 1) >= "0" And Mid(Acapo, I + 2, 1) <= "9") Then
+                        If I > 1 AndAlso Mid(Acapo, I - 1, 1) >= "0" AndAlso Mid(Acapo, I - 1, 1) <= "9" AndAlso (Mid(Acapo, I + 1, 1) >= "0" And Mid(Acapo, I + 1, 1) <= "9") AndAlso (Mid(Acapo, I + 2, 1) >= "0" And Mid(Acapo, I + 2, 1) <= "9") Then
                             Pos = Len(xx)
-                            While Mid(xx, Pos, 1) <> " "
+                            While Pos > 0 AndAlso Mid(xx, Pos, 1) <> " "
                                 Pos = Pos - 1
                             End While
                             ' The Mid statement replaces only one character, so only "€" is
-                            ' written here.
-                            Mid(xx, Pos, 1) = "€ "
+                            ' written here, and nothing when no space was written before.
+                            If Pos > 0 Then Mid(xx, Pos, 1) = "€ "
                             xx = xx & "."
                         Else
                             xx = xx & " "
                         End If
                     Case "."
                         ' A dot in the same digit pattern is dropped, so "1.234" becomes "1234".
-                        If Mid(Acapo, I - 1, 1) >= "0" And Mid(Acapo, I - 1, 1) <= "9" And (Mid(Acapo, I + 1, 1) >= "0" And Mid(Acapo, I + 1, 1) <= "9") And (Mid(Acapo, I + 2, 1) >= "0" And Mid(Acapo, I + 2, 1) <= "9") Then
+                        If I > 1 AndAlso Mid(Acapo, I - 1, 1) >= "0" AndAlso Mid(Acapo, I - 1, 1) <= "9" AndAlso (Mid(Acapo, I + 1, 1) >= "0" And Mid(Acapo, I + 1, 1) <= "9") AndAlso (Mid(Acapo, I + 2, 1) >= "0" And Mid(Acapo, I + 2, 1) <= "9") Then
                             xx = xx & ""
                         Else
                             xx = xx & "."

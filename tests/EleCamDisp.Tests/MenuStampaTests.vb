@@ -128,6 +128,10 @@ Public Class MenuStampaTests
         File.WriteAllText("IMPOSTAZIONI/SeparatoreXLS.txt", ";" & vbCrLf)
         Menu.ConvertiXLS("prova")
         Assert.Equal(";€1234.50 ; -5   a b 1 5 ;", File.ReadAllLines("fd1.csv")(0))
+        ' A cell with no space before its amount, and lines that begin with a comma or a dot.
+        File.WriteAllText("prova", Chr(179) & "12,50" & Chr(179) & vbCrLf & ",50" & vbCrLf & ".50" & vbCrLf)
+        Menu.ConvertiXLS("prova")
+        Assert.Equal({";12.50;", " 50", ".50"}, File.ReadAllLines("fd1.csv"))
     End Sub
 
     ' Word and Excel open their file with the program for it, which Mono's Process.Start can't
