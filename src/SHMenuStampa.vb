@@ -253,7 +253,7 @@ Public Class SHMenuStampa
             e.HasMorePages = False
             ' Resets STP once the last page is drawn, so a later print run does not start from an
             ' empty string.
-            STP = RTB.Text
+            STP = Converti1(RTB.Text)
         End If
     End Sub
 End Class

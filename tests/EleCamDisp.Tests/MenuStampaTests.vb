@@ -48,8 +48,10 @@ Public Class MenuStampaTests
         Next
         Dim Pagine As Integer
         Dim Anteprima As Form = Nothing
+        Dim Aperto As SHMenuStampa = Nothing
         Stampa(Finestra, #3/1/2027#, #3/2/2027#,
                Sub(Menu)
+                   Aperto = Menu
                    AddHandler Menu.PDoc.PrintPage, Sub(S, E) Pagine += 1
                    Anteprima = Dialogo(Menu.Button2,
                                        Sub(D)
@@ -63,6 +65,8 @@ Public Class MenuStampaTests
         Assert.IsType(Of PrintPreviewDialog)(Anteprima)
         ' 129 lines of report: two pages.
         Assert.Equal(2, Pagine)
+        ' What the preview's own print button prints next is converted too.
+        Assert.Equal(Aperto.Converti1(Aperto.RTB.Text), GetType(SHMenuStampa).GetField("STP", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Aperto))
     End Sub
 
     <Fact>
