@@ -68,11 +68,11 @@ Public Class ECD_main
     End Sub
 
     Private Sub DT1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DT1.KeyPress
-        If e.KeyChar = Chr(13) Then DT2.Focus()
+        If e.KeyChar = vbCr Then DT2.Focus()
     End Sub
 
     Private Sub DT2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DT2.KeyPress
-        If e.KeyChar = Chr(13) Then Button1.Focus()
+        If e.KeyChar = vbCr Then Button1.Focus()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -210,7 +210,7 @@ Public Class ECD_main
                     ' not free.
                     If Flag = 1 Then
                         RSScrivania.Fields("DataAl").Value = Mid(X, 7, 4) & Mid(X, 4, 2) & Mid(X, 1, 2)
-                        RSScrivania.Update(1)
+                        RSScrivania.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
                         Flag = 0
                     End If
                 Else
@@ -232,7 +232,7 @@ Public Class ECD_main
             ' A period still open after the loop is closed with X, which now holds the D2 day.
             If Flag = 1 Then
                 RSScrivania.Fields("DataAl").Value = Mid(X, 7, 4) & Mid(X, 4, 2) & Mid(X, 1, 2)
-                RSScrivania.Update(1)
+                RSScrivania.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
                 Flag = 0
             End If
             RSCamere.FindNext("NumeroHotel = 1")
