@@ -171,7 +171,7 @@ Public Class ECD_main
         Dim RSTabDispo As DAO.Recordset
         Dim DBCamere As DAO.Database
         Dim RSCamere As DAO.Recordset
-        Dim S1, S2 As String
+        Dim S1 As String
         Dim Riga(5) As String
         Dim Nfile As Integer
         Dim I As Integer
@@ -240,8 +240,6 @@ Public Class ECD_main
         DBCamere.Close()
         DBScrivania.Close()
 
-        S1 = Mid(D1, 7, 4) & Mid(D1, 4, 2) & Mid(D1, 1, 2)
-        S2 = Mid(D2, 7, 4) & Mid(D2, 4, 2) & Mid(D2, 1, 2)
         ' Column widths are 8, 8, 7, 12 and 12 characters; Riga(2), Riga(3), Riga(4) and each data
         ' row must keep the same widths or the box will not line up.
         Riga(1) = Chr(218) & CreaStringa(8, Chr(196)) & Chr(194) & CreaStringa(8, Chr(196)) & Chr(194) & CreaStringa(7, Chr(196)) & Chr(194) & CreaStringa(12, Chr(196)) & Chr(194) & CreaStringa(12, Chr(196)) & Chr(191)
