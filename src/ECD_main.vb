@@ -175,7 +175,7 @@ Public Class ECD_main
         Dim Riga(5) As String
         Dim Nfile As Integer
         Dim I As Integer
-        Dim W, X As String
+        Dim GiornoDopo, Giorno As String
         Dim Flag As Integer = 0
         Dim DBScrivania As DAO.Database
         Dim RSScrivania As DAO.Recordset
@@ -196,20 +196,21 @@ Public Class ECD_main
         Do Until RSCamere.NoMatch
             Label2.Text = RSCamere.Fields("NumeroCamera").Value.ToString
             ' Assumes the date text begins with dd/MM/yyyy; every Mid below relies on that layout.
-            X = Microsoft.VisualBasic.Left(D1, 10)
-            ' W is always the day after X, so each check covers the single night starting on X.
-            W = Format(DateAdd("d", 1, X), "dd/MM/yyyy")
+            Giorno = Microsoft.VisualBasic.Left(D1, 10)
+            ' GiornoDopo is always the day after Giorno, so each check covers the single night
+            ' starting on Giorno.
+            GiornoDopo = Format(DateAdd("d", 1, Giorno), "dd/MM/yyyy")
             ' The night of D2 itself is not checked; if D1 is on or after D2, no row is written
             ' for any room.
-            Do While DateDiff("d", X, D2) > 0
-                Label3.Text = X
+            Do While DateDiff("d", Giorno, D2) > 0
+                Label3.Text = Giorno
                 Label2.Refresh()
                 Label3.Refresh()
-                If CtrlDispo3(RSCamere.Fields("NumeroCamera").Value.ToString, X, W, "O", 0) = 0 Then
+                If CtrlDispo3(RSCamere.Fields("NumeroCamera").Value.ToString, Giorno, GiornoDopo, "O", 0) = 0 Then
                     ' A busy night closes the open period, so DataAl holds the first day that is
                     ' not free.
                     If Flag = 1 Then
-                        RSScrivania.Fields("DataAl").Value = Mid(X, 7, 4) & Mid(X, 4, 2) & Mid(X, 1, 2)
+                        RSScrivania.Fields("DataAl").Value = Mid(Giorno, 7, 4) & Mid(Giorno, 4, 2) & Mid(Giorno, 1, 2)
                         RSScrivania.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
                         Flag = 0
                     End If
@@ -222,16 +223,16 @@ Public Class ECD_main
                         RSScrivania.Fields("NumeroCamera").Value = RSCamere.Fields("NumeroCamera").Value
                         RSScrivania.Fields("TipoCamera").Value = RSCamere.Fields("TipoCamera").Value
                         RSScrivania.Fields("Letti").Value = RSCamere.Fields("PostiLetto").Value
-                        RSScrivania.Fields("DataDal").Value = Mid(X, 7, 4) & Mid(X, 4, 2) & Mid(X, 1, 2)
+                        RSScrivania.Fields("DataDal").Value = Mid(Giorno, 7, 4) & Mid(Giorno, 4, 2) & Mid(Giorno, 1, 2)
                         Flag = 1
                     End If
                 End If
-                X = Format(DateAdd("d", 1, X), "dd/MM/yyyy")
-                W = Format(DateAdd("d", 1, X), "dd/MM/yyyy")
+                Giorno = Format(DateAdd("d", 1, Giorno), "dd/MM/yyyy")
+                GiornoDopo = Format(DateAdd("d", 1, Giorno), "dd/MM/yyyy")
             Loop
-            ' A period still open after the loop is closed with X, which now holds the D2 day.
+            ' A period still open after the loop is closed with Giorno, which now holds the D2 day.
             If Flag = 1 Then
-                RSScrivania.Fields("DataAl").Value = Mid(X, 7, 4) & Mid(X, 4, 2) & Mid(X, 1, 2)
+                RSScrivania.Fields("DataAl").Value = Mid(Giorno, 7, 4) & Mid(Giorno, 4, 2) & Mid(Giorno, 1, 2)
                 RSScrivania.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
                 Flag = 0
             End If
