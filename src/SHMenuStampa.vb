@@ -116,9 +116,7 @@ Public Class SHMenuStampa
         PPS.Landscape = CheckBox1.Checked
         PDoc.DefaultPageSettings = PPS
         PDlg.Document = PDoc
-        Dim pdr As New System.Windows.Forms.DialogResult
-        pdr = PDlg.ShowDialog()
-        If pdr = System.Windows.Forms.DialogResult.OK Then
+        If PDlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             PDoc.Print()
         End If
     End Sub
