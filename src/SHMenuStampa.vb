@@ -140,8 +140,8 @@ Public Class SHMenuStampa
         Process.Start("DOC\fd" & Environ("PClocal") & ".doc")
     End Sub
     Public Sub ConvertiXLS(Testo As String)
-        Dim Acapo, Separatore, xx As String
-        Dim Y, I, F, Pos As Integer
+        Dim Riga, Separatore, RigaCSV As String
+        Dim FCSV, I, F, Pos As Integer
         ' Uses the first line of the settings file as the column separator, or "," if the file is
         ' missing.
         If Dir("IMPOSTAZIONI\SeparatoreXLS.txt") > "" Then
@@ -154,63 +154,63 @@ Public Class SHMenuStampa
         End If
         F = FreeFile()
         FileOpen(F, Testo, OpenMode.Input)
-        Y = FreeFile()
-        FileOpen(Y, "fd" & Environ("PCLocal") & ".csv", OpenMode.Output)
+        FCSV = FreeFile()
+        FileOpen(FCSV, "fd" & Environ("PCLocal") & ".csv", OpenMode.Output)
         While Not EOF(F)
-            Acapo = LineInput(F)
-            xx = ""
-            For I = 1 To Len(Acapo)
-                Select Case Mid(Acapo, I, 1)
+            Riga = LineInput(F)
+            RigaCSV = ""
+            For I = 1 To Len(Riga)
+                Select Case Mid(Riga, I, 1)
                     Case Chr(217), Chr(197), Chr(194), Chr(195), Chr(192), Chr(193), Chr(179), Chr(191), Chr(218), "|", "+"
-                        xx = xx & Separatore
+                        RigaCSV = RigaCSV & Separatore
                     ' This code counts as a column break only at the end of a line.
                     Case Chr(180)
-                        If I = Len(Acapo) Then
-                            xx = xx & Separatore
+                        If I = Len(Riga) Then
+                            RigaCSV = RigaCSV & Separatore
                         Else
-                            xx = xx & " "
+                            RigaCSV = RigaCSV & " "
                         End If
                     Case Chr(196)
-                        xx = xx & " "
+                        RigaCSV = RigaCSV & " "
                     Case ","
                         ' A comma with a digit before it and two digits after is taken as a
                         ' decimal comma. The last space already written becomes "€" and the comma
                         ' becomes ".", so " 1.234,50" is written as "€1234.50".
-                        If I > 1 AndAlso Mid(Acapo, I - 1, 1) >= "0" AndAlso Mid(Acapo, I - 1, 1) <= "9" AndAlso (Mid(Acapo, I + 1, 1) >= "0" And Mid(Acapo, I + 1, 1) <= "9") AndAlso (Mid(Acapo, I + 2, 1) >= "0" And Mid(Acapo, I + 2, 1) <= "9") Then
-                            Pos = Len(xx)
-                            While Pos > 0 AndAlso Mid(xx, Pos, 1) <> " "
+                        If I > 1 AndAlso Mid(Riga, I - 1, 1) >= "0" AndAlso Mid(Riga, I - 1, 1) <= "9" AndAlso (Mid(Riga, I + 1, 1) >= "0" And Mid(Riga, I + 1, 1) <= "9") AndAlso (Mid(Riga, I + 2, 1) >= "0" And Mid(Riga, I + 2, 1) <= "9") Then
+                            Pos = Len(RigaCSV)
+                            While Pos > 0 AndAlso Mid(RigaCSV, Pos, 1) <> " "
                                 Pos = Pos - 1
                             End While
                             ' The Mid statement replaces only one character, so only "€" is
                             ' written here, and nothing when no space was written before.
-                            If Pos > 0 Then Mid(xx, Pos, 1) = "€ "
-                            xx = xx & "."
+                            If Pos > 0 Then Mid(RigaCSV, Pos, 1) = "€ "
+                            RigaCSV = RigaCSV & "."
                         Else
-                            xx = xx & " "
+                            RigaCSV = RigaCSV & " "
                         End If
                     Case "."
                         ' A dot in the same digit pattern is dropped, so "1.234" becomes "1234".
-                        If I > 1 AndAlso Mid(Acapo, I - 1, 1) >= "0" AndAlso Mid(Acapo, I - 1, 1) <= "9" AndAlso (Mid(Acapo, I + 1, 1) >= "0" And Mid(Acapo, I + 1, 1) <= "9") AndAlso (Mid(Acapo, I + 2, 1) >= "0" And Mid(Acapo, I + 2, 1) <= "9") Then
-                            xx = xx & ""
+                        If I > 1 AndAlso Mid(Riga, I - 1, 1) >= "0" AndAlso Mid(Riga, I - 1, 1) <= "9" AndAlso (Mid(Riga, I + 1, 1) >= "0" And Mid(Riga, I + 1, 1) <= "9") AndAlso (Mid(Riga, I + 2, 1) >= "0" And Mid(Riga, I + 2, 1) <= "9") Then
+                            RigaCSV = RigaCSV & ""
                         Else
-                            xx = xx & "."
+                            RigaCSV = RigaCSV & "."
                         End If
                     Case "-"
                         ' A minus sign is kept only before a digit. Otherwise it becomes a space.
-                        If Mid(Acapo, I + 1, 1) >= "0" And Mid(Acapo, I + 1, 1) <= "9" Then
-                            xx = xx & Mid(Acapo, I, 1)
+                        If Mid(Riga, I + 1, 1) >= "0" And Mid(Riga, I + 1, 1) <= "9" Then
+                            RigaCSV = RigaCSV & Mid(Riga, I, 1)
                         Else
-                            xx = xx & " "
+                            RigaCSV = RigaCSV & " "
                         End If
                     Case Else
-                        xx = xx & Mid(Acapo, I, 1)
+                        RigaCSV = RigaCSV & Mid(Riga, I, 1)
                 End Select
             Next
             ' Print adds no line break itself, so vbCrLf ends each row.
-            Print(Y, xx & vbCrLf)
+            Print(FCSV, RigaCSV & vbCrLf)
         End While
         FileClose(F)
-        FileClose(Y)
+        FileClose(FCSV)
     End Sub
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         ConvertiXLS("fd" & Environ("PCLocal"))
